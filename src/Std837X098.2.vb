@@ -226,14 +226,14 @@ Partial Class Std837X098
                     Else
                         M_Relation2 = 21
                     End If
-                    M_Relation1 = GetRelation1(relation1)
+                    M_Relation1 = Utility.GetRelation1(relation1)
 
                     M_PatClaim_CLM = GetSegment("CLM")
                     My.Settings.M_LineCount = My.Settings.M_LineCount + 1
 
                     ' DTPTag is set before each GetSegment("DTP") call. Each branch builds a pair
                     ' of dates, which is why the line count rises by 2.
-                    If Illness_date = Nothing Or same_illness_date Then
+                    If Illness_date = Nothing Or same_illness_date = Nothing Then
                         iDTP2300SgnCnt = 0
                     Else
                         DTPTag = "431"
@@ -296,7 +296,7 @@ Partial Class Std837X098
                     ' a REF X4 segment, and any other result gives neither.
                     iPriorAthCd = 0
                     If Prior_Auth_Number <> Nothing And Prior_Auth_Number <> "" Then
-                        iPriorAthCd = Validate_PriorAuthNum(Prior_Auth_Number)
+                        iPriorAthCd = Utility.Validate_PriorAuthNum(Prior_Auth_Number)
                     End If
 
                     If Prior_Auth_Number <> Nothing And Prior_Auth_Number <> "" And iPriorAthCd = 2 Then
@@ -397,8 +397,8 @@ Partial Class Std837X098
                         Trim(M_SrvFac_Address) & Trim(M_SrvFacCSZ_N4) & Trim(M_SrvFac_SecIdentity)
                 End If
 
-                M_ServiceDt_Frm = GetDate(from_Date)
-                M_ServiceDt_To = GetDate(to_Date)
+                M_ServiceDt_Frm = Utility.GetDate(from_Date)
+                M_ServiceDt_To = Utility.GetDate(to_Date)
                 '-------------------------------
                 M_Ref1 = GetSegment("DTP_472")
                 My.Settings.M_LineCount = My.Settings.M_LineCount + 1
@@ -470,7 +470,7 @@ Partial Class Std837X098
                 End If
 
                 If (Trim(bill_notes <> "") And bill_notes <> Nothing) And Not (Trim(bill_notes) = "None") Then
-                    M_Service = GetSegment("NTE")
+                    M_LineNote = GetSegment("NTE")
                     My.Settings.M_LineCount = My.Settings.M_LineCount + 1
                 End If
 
@@ -513,13 +513,13 @@ Partial Class Std837X098
 
             ' Called only after every row has been processed, so a failure partway through writes
             ' nothing and returns False.
-            edi_segment(0, Trim(strAllBatchCliams))
+            Utility.edi_segment(0, Trim(strAllBatchCliams))
             '----------------------------------------------------
             'END STD 837 FILE CREATION
             '_____________________________________________________
 
         Catch ex As Exception
-            Logging("Exception: Std837X098 -> GenerateMedicareEDIReport - " & ex.Message)
+            Utility.Logging("Exception: Std837X098 -> GenerateMedicareEDIReport - " & ex.Message)
             Return False
         End Try
 
