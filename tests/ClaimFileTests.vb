@@ -14,10 +14,7 @@ Public Class ClaimFileTests
 
             Assert.Equal({fileName}, Directory.GetFiles(work.Output).Select(AddressOf Path.GetFileName))
             Dim segments = work.Segments(fileName)
-            ClaimEnvelope.AssertWellFormed(segments)
-            ' One billing provider with its two patients; LX restarts for each claim.
-            Assert.Equal({"HL*1**20*1", "HL*2*1*22*0", "HL*3*1*22*0"}, segments.Where(Function(s) s.StartsWith("HL*")))
-            Assert.Equal({"LX*1", "LX*2", "LX*1"}, segments.Where(Function(s) s.StartsWith("LX*")))
+            ClaimFile.AssertSampleClaims(segments)
             Assert.Contains("CLM*CL1002*" & If(fileType = "MEDICARE", "80.00", "0000080.00") & "***11::1*Y*A*Y*Y", segments)
         End Using
     End Sub
@@ -58,7 +55,7 @@ Public Class ClaimFileTests
             Dim segments = SecondClaimAs(work, fileType, "PRIOR_AUTH_NUMBER", "12345")
 
             Assert.Equal({"REF*X4*12A4567890", "REF*G1*12345"}, segments.Where(Function(s) s.StartsWith("REF*X4") Or s.StartsWith("REF*G1")))
-            ClaimEnvelope.AssertWellFormed(segments)
+            ClaimFile.AssertWellFormed(segments)
         End Using
     End Sub
 
@@ -82,7 +79,7 @@ Public Class ClaimFileTests
             Dim segments = work.Segments("MEDI_EDI_0001.txt")
             Dim note = Array.IndexOf(segments, "NTE*ADD*FOLLOW UP IN TWO WEEKS")
             Assert.Equal({"LX*1", "SV1*HC:99212*80*UN*1***1**Y", "DTP*472*D8*20240201"}, segments.Skip(note - 3).Take(3))
-            ClaimEnvelope.AssertWellFormed(segments)
+            ClaimFile.AssertWellFormed(segments)
         End Using
     End Sub
 
@@ -95,7 +92,7 @@ Public Class ClaimFileTests
             Dim segments = SecondClaimAs(work, fileType, "ILLNESS_DATE", "2024-01-20")
 
             Assert.Equal({"DTP*431*D8*20240102", "DTP*438*D8*20231120"}, segments.Where(Function(s) s.StartsWith("DTP*43")))
-            ClaimEnvelope.AssertWellFormed(segments)
+            ClaimFile.AssertWellFormed(segments)
         End Using
     End Sub
 

@@ -22,10 +22,7 @@ Public Class SqlServerTests
                 server.Stop()
             End Try
 
-            Dim segments = work.Segments("BCBS_EDI_0001.txt")
-            ClaimEnvelope.AssertWellFormed(segments)
-            Assert.Equal({"CLM*CL1001", "CLM*CL1002"}, segments.Where(Function(s) s.StartsWith("CLM*")).Select(Function(s) s.Substring(0, 10)))
-            Assert.Equal({"LX*1", "LX*2", "LX*1"}, segments.Where(Function(s) s.StartsWith("LX*")))
+            ClaimFile.AssertSampleClaims(work.Segments("BCBS_EDI_0001.txt"))
         End Using
     End Sub
 
