@@ -7,14 +7,12 @@ Friend Class NM1_DN
     Dim L2310A_NM103 As Object
     Dim L2310A_NM104 As Object
     Dim L2310A_NM109 As Object
-    Dim report_Tag As Object
     Dim M_Seperator As Object = My.Settings.M_Seperator
     Dim M_LineSeperator As Object = My.Settings.M_LineSeperator
 
     Property Transaction() As String
         Get
-            ' The four separators after the first name leave NM105 through NM107 empty. Both
-            ' reports write the same layout, whatever the tag.
+            ' The four separators after the first name leave NM105 through NM107 empty.
             PAT_L2310A_NM1 = "NM1" & M_Seperator & "DN" & M_Seperator & "1" & M_Seperator & L2310A_NM103 & _
              M_Seperator & L2310A_NM104 & M_Seperator & M_Seperator & M_Seperator & M_Seperator & "XX" & _
              M_Seperator & L2310A_NM109 & M_LineSeperator
@@ -53,7 +51,7 @@ Friend Class NM1_DN
             Return ""
         End Get
         Set(ByVal value As String)
-            report_Tag = value
+            ' Both reports write the same layout, so the tag is not kept.
         End Set
     End Property
 End Class

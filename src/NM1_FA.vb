@@ -7,15 +7,13 @@ Friend Class NM1_FA
     Dim L2310D_NM103 As Object
     Dim L2310D_NM109 As Object
     Dim import_Name As Object
-    Dim report_Tag As Object
     Dim M_Seperator As Object = My.Settings.M_Seperator
     Dim M_LineSeperator As Object = My.Settings.M_LineSeperator
 
     Property Transaction() As String
         Get
             ' The facility's NPI (XX) is written only when ImportFacilityName is YES and a number
-            ' was given; otherwise the segment ends after the name, e.g. NM1*FA*2*NAME~. Both
-            ' reports write the same layout, whatever the tag.
+            ' was given; otherwise the segment ends after the name, e.g. NM1*FA*2*NAME~.
             PAT_L2310D_NM1 = "NM1" & M_Seperator & "FA" & M_Seperator & "2" & M_Seperator & L2310D_NM103
             If import_Name = "YES" And Len(L2310D_NM109) > 0 Then
                 PAT_L2310D_NM1 = PAT_L2310D_NM1 & M_Seperator & M_Seperator & M_Seperator & M_Seperator & M_Seperator & _
@@ -57,7 +55,7 @@ Friend Class NM1_FA
             Return ""
         End Get
         Set(ByVal value As String)
-            report_Tag = value
+            ' Both reports write the same layout, so the tag is not kept.
         End Set
     End Property
 End Class
