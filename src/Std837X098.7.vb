@@ -20,7 +20,7 @@ Partial Friend Class Std837X098
             My.Settings.M_Rows = 1  ' Current  Claims 
             My.Settings.M_Test_Val = 129 ' Combine Claims 
             My.Settings.M_EDIFileName = "BCBS_EDI_"
-            My.Settings.M_HLSubCtr = 1
+            My.Settings.M_HLSubCtr = 0
 
             ' The separators are read once, so a settings change during the run does not affect
             ' this batch.
@@ -79,7 +79,8 @@ Partial Friend Class Std837X098
                 If M_ProvNum <> ren_doc_pnum Then
                     M_ProvNum = ren_doc_pnum
                     My.Settings.M_ProvNum = M_ProvNum
-                    My.Settings.M_HLCtr = My.Settings.M_HLCtr + 1
+                    My.Settings.M_HLSubCtr = My.Settings.M_HLSubCtr + 1
+                    My.Settings.M_HLCtr = My.Settings.M_HLSubCtr
                     strClaimSegment = strClaimSegment & GetSegment("HL") '' Policy Holder
                     My.Settings.M_LineCount = My.Settings.M_LineCount + 1
 

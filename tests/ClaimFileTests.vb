@@ -71,6 +71,18 @@ Public Class ClaimFileTests
         End Using
     End Sub
 
+    <Theory>
+    <InlineData("MEDICARE")>
+    <InlineData("HIGHMARK")>
+    Public Sub ASecondRenderingDoctorTakesTheNextHLNumbers(ByVal fileType As String)
+        Using work As New WorkFolder()
+            Dim segments = SecondClaimAs(work, fileType, "REN_DOC_PNUM", "0999999")
+
+            Assert.Equal({"HL*1**20*1", "HL*2*1*22*0", "HL*3**20*1", "HL*4*3*22*0"}, segments.Where(Function(s) s.StartsWith("HL*")))
+            ClaimFile.AssertWellFormed(segments)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BillNoteFollowsItsServiceLine()
         Using work As New WorkFolder()
