@@ -24,7 +24,7 @@ Class AMT
 
     Public Property AMT_VALUE() As Double
         Get
-            Return ""
+            Return 0
         End Get
         Set(ByVal value As Double)
             L2300_AMT02 = value

@@ -34,16 +34,14 @@ Friend Class DataUtility
     ''' element of a record maps to one column, in a fixed order.
     ''' </summary>
     Public Sub readXmlFile(ByVal filePath As String)
-        ' Any exception ends processing of the whole file without notice, including malformed XML,
-        ' unexpected element order or a value a column rejects. Rows added for earlier records
-        ' stay in tblEDI, the current record is dropped, and the caller is not told.
+        ' Any exception, including malformed XML, unexpected element order, a value a column
+        ' rejects or a missing or locked file, is thrown on to the caller, and the file is closed.
+        Dim sReader As XmlTextReader = Nothing
         Try
             Dim DrRow As DataRow
             Dim xPath As String
             xPath = filePath
-            ' A missing or locked file raises an exception inside the Try and is swallowed like
-            ' any other read error.
-            Dim sReader As New XmlTextReader(xPath)
+            sReader = New XmlTextReader(xPath)
             ' With no resolver, the reader does not fetch external DTDs or entities referenced in
             ' the file.
             sReader.XmlResolver = Nothing
@@ -816,6 +814,9 @@ Friend Class DataUtility
 
             sReader.Close()
         Catch ex As Exception
+            Throw
+        Finally
+            If sReader IsNot Nothing Then sReader.Close()
         End Try
     End Sub
 
@@ -939,9 +940,10 @@ Friend Class DataUtility
             fleEDI.WriteLine(xContent)
             fleEDI.Close()
         ElseIf flg = 1 Then
-            ' Mode 8 opens the file for appending, and True creates it if missing. The setting is
-            ' used as stored, with no Trim and no ".txt" added.
-            fleEDI = fso.OpenTextFile(My.Settings.gvFilePathRoot + My.Settings.M_EDIFileName, 8, True)
+            ' Mode 8 opens the file for appending, and True creates it if missing. The name is
+            ' built as for flg 0, so both write the same file.
+            m_Filename = Trim(My.Settings.M_EDIFileName) + ".txt"
+            fleEDI = fso.OpenTextFile(My.Settings.gvFilePathRoot & m_Filename, 8, True)
             fleEDI.WriteLine(xContent)
             fleEDI.Close()
         End If
@@ -1035,7 +1037,7 @@ Friend Class DataUtility
         Dim m_StringB, TestNum, CountStr
         m_StringB = ""
         M_String = Replace(M_String, "-", "")
-        CountStr = Len(Trim(M_String))
+        CountStr = Len(M_String)
 
         For TestNum = 1 To CountStr Step 1
             Dim TestLetter = Mid(M_String, TestNum, 1)

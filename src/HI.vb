@@ -63,16 +63,15 @@ Class HI
                     l4 = l41 & l42
                 End If
 
-                ' Only gap-free runs of codes match a branch. If a blank code sits between set
-                ' codes, such as Diag2 blank and Diag3 set, no branch matches and an empty string
-                ' is returned. The Medicare path would instead write Diag1 alone.
+                ' As on the Medicare path, the codes are written up to the first blank one, so
+                ' Diag2 blank and Diag3 set gives Diag1 alone.
                 If l1 <> "" And l2 <> "" And l3 <> "" And l4 <> "" Then
                     PAT_L2300_HI = "HI" & M_Seperator & l1 & M_Seperator & l2 & M_Seperator & l3 & M_Seperator & l4 & M_LineSeperator
                 ElseIf l1 <> "" And l2 <> "" And l3 <> "" And l4 = "" Then
                     PAT_L2300_HI = "HI" & M_Seperator & l1 & M_Seperator & l2 & M_Seperator & l3 & M_LineSeperator
-                ElseIf l1 <> "" And l2 <> "" And l3 = "" And l4 = "" Then
+                ElseIf l1 <> "" And l2 <> "" And l3 = "" Then
                     PAT_L2300_HI = "HI" & M_Seperator & l1 & M_Seperator & l2 & M_LineSeperator
-                ElseIf l1 <> "" And l2 = "" And l3 = "" And l4 = "" Then
+                ElseIf l1 <> "" And l2 = "" Then
                     PAT_L2300_HI = "HI" & M_Seperator & l1 & M_LineSeperator
                 End If
             End If

@@ -14,7 +14,7 @@ Friend Class LX
     End Property
     Public Property CPT_NO() As Integer
         Get
-            Return ""
+            Return 0
         End Get
         Set(ByVal value As Integer)
             L2400_LX01 = value

@@ -11,19 +11,19 @@ Class NM1_PR
 
 
     ''' <summary>
-    ''' Reading this overwrites the stored NM109. With tag MEDICARE and NM109 "PA", the first read
-    ''' gives 00865 and a second read gives 00805.
+    ''' With tag MEDICARE, NM109 "PA" gives 00865 and any other NM109 gives 00805, on every read.
     ''' </summary>
     Property Transaction() As String
         Get
             L2010BB_NM101 = "PR"
             L2010BB_NM102 = "2"
             L2010BB_NM108 = "PI"
+            Dim payerId As Object = L2010BB_NM109
             If payr_identifier = "MEDICARE" Then
                 If L2010BB_NM109 = "PA" Then
-                    L2010BB_NM109 = "00865"
+                    payerId = "00865"
                 Else
-                    L2010BB_NM109 = "00805"
+                    payerId = "00805"
                 End If
 
             Else
@@ -35,7 +35,7 @@ Class NM1_PR
              M_Seperator & L2010BB_NM103
             ' The five separators leave NM104 through NM107 empty.
             SUB_L2010BB_NM1 = SUB_L2010BB_NM1 & M_Seperator & M_Seperator & M_Seperator & M_Seperator & _
-             M_Seperator & L2010BB_NM108 & M_Seperator & L2010BB_NM109 & M_LineSeperator
+             M_Seperator & L2010BB_NM108 & M_Seperator & payerId & M_LineSeperator
             Return SUB_L2010BB_NM1
 
         End Get

@@ -23,9 +23,9 @@ Class REF
         Get
             If L2010AA_REF01 = "1B" Then
                 If PRACTICE_TYPEID = -111 Then 'IDs of HOSPITAL Types
-                    ' The first character is compared with the number 0, so a non-digit there
-                    ' throws. Only one zero is removed, so "00123" becomes "0123".
-                    If Mid(ren_doc_pnum, 1, 1) = 0 Then ' IF 0 remove Zero as it reflects in AHA CCN
+                    L2310B_REF01 = L2010AA_REF01
+                    ' Only one zero is removed, so "00123" becomes "0123".
+                    If Mid(ren_doc_pnum, 1, 1) = "0" Then ' IF 0 remove Zero as it reflects in AHA CCN
                         L2310B_REF02 = Mid(Trim(ren_doc_pnum), 2, Len(Trim(ren_doc_pnum)))
                     Else
                         L2310B_REF02 = Trim(ren_doc_pnum)
@@ -36,18 +36,16 @@ Class REF
                     ' PracticeTypeId defaults to 0, so the rendering number is used unless it is
                     ' set to 1.
                     If PRACTICE_TYPEID <> 1 Then ''MCR Has different License and Medicare Number
-                        If Mid(ren_doc_pnum, 1, 1) = 0 Then ' IF 0 remove Zero as it reflects in Perimiter Pnumber
+                        If Mid(ren_doc_pnum, 1, 1) = "0" Then ' IF 0 remove Zero as it reflects in Perimiter Pnumber
                             L2010AA_REF02 = Mid(Trim(ren_doc_pnum), 2, Len(Trim(ren_doc_pnum)))
                         Else
                             L2010AA_REF02 = Trim(ren_doc_pnum)
                         End If
                     Else
-                        ' The value is trimmed before this check, but a value without a leading
-                        ' zero is used untrimmed.
-                        If Mid(Trim(BILLING_PROVIDER_NUM), 1, 1) = 0 Then
+                        If Mid(Trim(BILLING_PROVIDER_NUM), 1, 1) = "0" Then
                             L2010AA_REF02 = Mid(Trim(BILLING_PROVIDER_NUM), 2, Len(Trim(BILLING_PROVIDER_NUM)))
                         Else
-                            L2010AA_REF02 = BILLING_PROVIDER_NUM
+                            L2010AA_REF02 = Trim(BILLING_PROVIDER_NUM)
                         End If
                     End If
                     BILL_L2010AA_REF = "REF" & M_Seperator & L2010AA_REF01 & M_Seperator & L2010AA_REF02 & M_LineSeperator

@@ -28,18 +28,16 @@ Friend Class REF_Facility
                     If PRACTICE_TYPEID <> 1 Then
                         ' Only one leading "0" is dropped, so "00123" becomes "0123", and "0123"
                         ' becomes "123".
-                        If Mid(ren_doc_pnum, 1, 1) = 0 Then
+                        If Mid(ren_doc_pnum, 1, 1) = "0" Then
                             L2310D_REF02 = Mid(Trim(ren_doc_pnum), 2, Len(Trim(ren_doc_pnum)))
                         Else
-                            ' The rendering number is trimmed here, while the billing number at
-                            ' the matching place below is kept untrimmed.
                             L2310D_REF02 = Trim(ren_doc_pnum)
                         End If
                     Else
-                        If Mid(BILLING_PROVIDER_NUM, 1, 1) = 0 Then
+                        If Mid(BILLING_PROVIDER_NUM, 1, 1) = "0" Then
                             L2310D_REF02 = Mid(Trim(BILLING_PROVIDER_NUM), 2, Len(Trim(BILLING_PROVIDER_NUM)))
                         Else
-                            L2310D_REF02 = BILLING_PROVIDER_NUM
+                            L2310D_REF02 = Trim(BILLING_PROVIDER_NUM)
                         End If
                     End If
                 End If

@@ -24,7 +24,7 @@ Friend Class SE
     End Property
     Property LineCount() As Integer
         Get
-            Return ""
+            Return 0
         End Get
         Set(ByVal value As Integer)
             ' Stored value is one more than given, so a LineCount of 24 writes 25 into SE01.

@@ -97,6 +97,8 @@ Partial Class Std837X098
                 If M_ProvNum <> ren_doc_pnum Then
                     M_ProvNum = ren_doc_pnum
                     My.Settings.M_ProvNum = M_ProvNum
+                    ' A new provider always opens its own subscriber and claim block below.
+                    M_PatienID = String.Empty
 
                     My.Settings.M_HLCtr = My.Settings.M_HLCtr + 1
                     My.Settings.M_HLFlag = 0
@@ -170,8 +172,8 @@ Partial Class Std837X098
                                 & Trim(M_Pay2Prov_SecIdentity)
                 End If
 
-                ' A new subscriber and claim block starts when either the patient or the service
-                ' facility changes. The same patient at two facilities gives two claims.
+                ' A new subscriber and claim block starts when the provider, the patient or the
+                ' service facility changes. The same patient at two facilities gives two claims.
                 If M_PatienID <> patient_id Or My.Settings.M_LastSrvFacility <> facility_Name Then
                     My.Settings.M_LastSrvFacility = facility_Name
                     M_PatienID = patient_id
@@ -361,7 +363,7 @@ Partial Class Std837X098
 
                     My.Settings.M_LineCount = My.Settings.M_LineCount + 1
 
-                    If (facility_Address1 <> Nothing And facility_Address1 <> "") Or facility_Address2 = Nothing Or facility_Address2 = "" Then
+                    If (facility_Address1 <> Nothing And facility_Address1 <> "") And (facility_Address2 = Nothing Or facility_Address2 = "") Then
                         M_SrvFac_Address = GetSegment("N3_Facility")
                         My.Settings.M_LineCount = My.Settings.M_LineCount + 1
                     ElseIf facility_Address1 <> Nothing And facility_Address1 <> "" And facility_Address2 <> Nothing And facility_Address2 <> "" Then
@@ -445,7 +447,7 @@ Partial Class Std837X098
                     End If
                 End If
 
-                If emergency = 0 Or emergency <> Nothing Then
+                If emergency <> 0 And emergency <> Nothing Then
                     M_Emergency_Indicator = "Y"
                 Else
                     M_Emergency_Indicator = ""
@@ -464,7 +466,7 @@ Partial Class Std837X098
                 ElseIf (modifier1 <> "" Or modifier1 <> Nothing) And (modifier2 = "" Or modifier2 = Nothing) And (modifier3 = "" Or modifier3 = Nothing) And (modifier4 = "" Or modifier4 = Nothing) Then
                     M_Service = GetSegment("SV1")
                     My.Settings.M_LineCount = My.Settings.M_LineCount + 1
-                ElseIf (modifier1 = "" Or modifier1 = Nothing) And (modifier2 = "" Or modifier2 = Nothing) And (modifier3 = "" Or modifier3 = Nothing) And (modifier4 = "" Or modifier4 = Nothing) Then
+                Else
                     M_Service = GetSegment("SV1")
                     My.Settings.M_LineCount = My.Settings.M_LineCount + 1
                 End If

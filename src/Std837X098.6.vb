@@ -8,11 +8,8 @@ Partial Friend Class Std837X098
     ''' </summary>
     Private Sub AssingDbValues(ByVal curRow As DataRow)
         ' All assignments share one Try and run in the order written. If a column read or
-        ' conversion fails, every field above that point already holds the new row's value. Every
-        ' field below keeps whatever it held before, which can be the previous row's data. Fields
-        ' are not cleared before the reads start, so after a logged failure the object can mix two
-        ' records. When adding or moving a block, remember that its position decides which fields
-        ' survive a failure.
+        ' conversion fails, the failure is logged and thrown on, so the report stops and returns
+        ' False rather than build a claim from a half-read row.
         Try
             ' Every block tests IsDBNull before touching the value. Without this test, a null text
             ' column would come back as an empty string from DBNull's ToString. A null date or
@@ -1206,11 +1203,11 @@ Partial Friend Class Std837X098
                 outside_lab = curRow.Item("outside_lab").ToString()
             End If
         Catch ex As Exception
-            ' The exception is logged and swallowed. The caller is not told that the read stopped
-            ' partway, and only ex.Message is written, not the stack trace. For a missing column,
-            ' DataRow raises ArgumentException, whose message names the column. A failed
-            ' conversion's message does not say which column was being read.
+            ' Only ex.Message is written, not the stack trace. For a missing column, DataRow
+            ' raises ArgumentException, whose message names the column. A failed conversion's
+            ' message does not say which column was being read.
             Utility.Logging("Exception: Std837X098 -> AssingDbValues:" + ex.Message)
+            Throw
         End Try
     End Sub
 End Class

@@ -38,8 +38,8 @@ Partial Friend Class Std837X098
                 M_Var4 = My.Settings.M_LineCount
 
                 ' M_Col1 holds the previous row's value and is then forced to 1, so the ISA to
-                ' NM1_40 header block is written only for the first row of a run, and not even
-                ' then if M_Col1 was already 1 from an earlier run.
+                ' NM1_40 header block is written only for the first row of a run;
+                ' RefreshGlobalVariables has set it to 0 before that row.
                 Dim LineNumberCTR = My.Settings.M_Col1
                 My.Settings.M_Col1 = 1
 
@@ -79,6 +79,8 @@ Partial Friend Class Std837X098
                 If M_ProvNum <> ren_doc_pnum Then
                     M_ProvNum = ren_doc_pnum
                     My.Settings.M_ProvNum = M_ProvNum
+                    ' A new provider always opens its own subscriber and claim block below.
+                    M_PatienID = String.Empty
                     My.Settings.M_HLSubCtr = My.Settings.M_HLSubCtr + 1
                     My.Settings.M_HLCtr = My.Settings.M_HLSubCtr
                     strClaimSegment = strClaimSegment & GetSegment("HL") '' Policy Holder
@@ -107,9 +109,8 @@ Partial Friend Class Std837X098
                 End If
 
 
-                ' A provider change alone never opens a new claim, because the billing block above
-                ' has already copied facility_Name into M_LastSrvFacility; only a new patient or a
-                ' new facility does.
+                ' A new provider, patient or facility opens a new claim; the billing block above has
+                ' emptied M_PatienID for a new provider.
                 If M_PatienID <> patient_id Or My.Settings.M_LastSrvFacility <> facility_Name Then
                     My.Settings.M_LastSrvFacility = facility_Name
                     M_PatienID = patient_id

@@ -169,7 +169,7 @@ Public Class VALVIRIAComponent
             utility.Logging(errorDescription)
 
         Catch ex As Exception
-            Logging("Exception: VALVIRIAComponent -> LogError: " & ex.Message)
+            utility.Logging("Exception: VALVIRIAComponent -> LogError: " & ex.Message)
         End Try
     End Sub
 

@@ -33,6 +33,14 @@ Public Class ClaimFileTests
             Assert.False(work.FromAccess(database, "MEDICARE", standard:=""))
             Assert.Contains("EdiMainClassFunctionCall -> Select a standard first", work.Log())
             Assert.False(New EDImain().EdiMainClassFunctionCall("Std837X098", "FTP", "ACCESS", database, New ArrayList(), "", "", "", "", work.Output, "MEDICARE"))
+            ' A table without one of the columns that a claim is read from.
+            Dim lacking = work.MakeDatabase(WorkFolder.SampleRows(), "lacking.mdb")
+            Using connection As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lacking), drop As New Mono.Data.Sqlite.SqliteCommand("ALTER TABLE edisubmit DROP COLUMN FACILITY_NUMBER", connection)
+                connection.Open()
+                drop.ExecuteNonQuery()
+            End Using
+            Assert.False(work.FromAccess(lacking, "HIGHMARK"))
+            Assert.Contains("Exception: Std837X098 -> AssingDbValues:", work.Log())
 
             Assert.Empty(Directory.GetFiles(work.Output))
         End Using
@@ -68,6 +76,9 @@ Public Class ClaimFileTests
 
             Dim pointers = segments.Where(Function(s) s.StartsWith("SV1*")).Select(Function(s) s.Split("*"c)(7))
             Assert.Equal({"1:2", "1:2", "1:3"}, pointers)
+            ' HI stops at the blank second diagnosis.
+            Assert.Equal({"HI*BK:25000*BF:4019", "HI*BK:V700"}, segments.Where(Function(s) s.StartsWith("HI*")))
+            ClaimFile.AssertWellFormed(segments)
         End Using
     End Sub
 
@@ -76,7 +87,8 @@ Public Class ClaimFileTests
     <InlineData("HIGHMARK")>
     Public Sub ASecondRenderingDoctorTakesTheNextHLNumbers(ByVal fileType As String)
         Using work As New WorkFolder()
-            Dim segments = SecondClaimAs(work, fileType, "REN_DOC_PNUM", "0999999")
+            ' The first claim's patient, under a doctor whose number begins with a letter.
+            Dim segments = SecondClaimAs(work, fileType, "REN_DOC_PNUM", "A999999", "PATIENT_ID", "P001")
 
             Assert.Equal({"HL*1**20*1", "HL*2*1*22*0", "HL*3**20*1", "HL*4*3*22*0"}, segments.Where(Function(s) s.StartsWith("HL*")))
             ClaimFile.AssertWellFormed(segments)
@@ -90,7 +102,27 @@ Public Class ClaimFileTests
 
             Dim segments = work.Segments("MEDI_EDI_0001.txt")
             Dim note = Array.IndexOf(segments, "NTE*ADD*FOLLOW UP IN TWO WEEKS")
-            Assert.Equal({"LX*1", "SV1*HC:99212*80*UN*1***1**Y", "DTP*472*D8*20240201"}, segments.Skip(note - 3).Take(3))
+            Assert.Equal({"LX*1", "SV1*HC:99212*80*UN*1***1", "DTP*472*D8*20240201"}, segments.Skip(note - 3).Take(3))
+            ClaimFile.AssertWellFormed(segments)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MedicareServiceLineHasItsOwnModifiersAndEmergency()
+        Using work As New WorkFolder()
+            Dim segments = SecondClaimAs(work, "MEDICARE", "MODIFIER2", "59", "EMERGENCY", "1")
+
+            Assert.Equal({"SV1*HC:99213:25*125*UN*1***1:2", "SV1*HC:93000*270.72*UN*1***1:2", "SV1*HC:99212:59*80*UN*1***1**Y"}, segments.Where(Function(s) s.StartsWith("SV1*")))
+            ClaimFile.AssertWellFormed(segments)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MedicareFacilityWithoutAnAddressHasNoN3()
+        Using work As New WorkFolder()
+            Dim segments = SecondClaimAs(work, "MEDICARE", "FACILITY_ADDRESS1", "")
+
+            Assert.DoesNotContain("N3*", segments)
             ClaimFile.AssertWellFormed(segments)
         End Using
     End Sub

@@ -34,16 +34,15 @@ Public Class XmlSourceTests
     End Sub
 
     <Fact>
-    Public Sub RecordOutOfOrderKeepsTheRecordsBeforeIt()
+    Public Sub RecordOutOfOrderReturnsFalseAndWritesNothing()
         Using work As New WorkFolder()
             Dim claims = SampleXml()
             claims.Root.Elements().Last().Element("MIDDLE_NAME").Remove()
 
-            Assert.True(FromXml(work, claims))
+            Assert.False(FromXml(work, claims))
 
-            Dim segments = work.Segments("BCBS_EDI_.txt")
-            Assert.Equal({"CLM*CL1001"}, segments.Where(Function(s) s.StartsWith("CLM*")).Select(Function(s) s.Substring(0, 10)))
-            Assert.Equal({"LX*1", "LX*2"}, segments.Where(Function(s) s.StartsWith("LX*")))
+            Assert.Contains("Exception: StrategyForXmlDataSource -> Execute:", work.Log())
+            Assert.Empty(Directory.GetFiles(work.Output))
         End Using
     End Sub
 
