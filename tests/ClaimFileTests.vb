@@ -117,10 +117,12 @@ Public Class ClaimFileTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub MedicareFacilityWithoutAnAddressHasNoN3()
+    <Theory>
+    <InlineData("MEDICARE")>
+    <InlineData("HIGHMARK")>
+    Public Sub FacilityWithoutAnAddressHasNoN3(ByVal fileType As String)
         Using work As New WorkFolder()
-            Dim segments = SecondClaimAs(work, "MEDICARE", "FACILITY_ADDRESS1", "")
+            Dim segments = SecondClaimAs(work, fileType, "FACILITY_ADDRESS1", "")
 
             Assert.DoesNotContain("N3*", segments)
             ClaimFile.AssertWellFormed(segments)
