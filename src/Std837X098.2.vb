@@ -256,7 +256,7 @@ Partial Class Std837X098
                         My.Settings.M_LineCount = My.Settings.M_LineCount + 2
                     End If
 
-                    If pv_from_hosp_date = Nothing Then
+                    If pv_from_hosp_date = Nothing Or pv_to_hosp_date = Nothing Then
                         idtp2300sgn2cnt = 0
                     Else
                         ' M_Var3 is set before each of the two hospital DTP calls, admission first

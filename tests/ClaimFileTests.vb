@@ -132,12 +132,14 @@ Public Class ClaimFileTests
     <Theory>
     <InlineData("MEDICARE")>
     <InlineData("HIGHMARK")>
-    Public Sub IllnessDatesNeedBothDates(ByVal fileType As String)
+    Public Sub ClaimDatePairsNeedBothDates(ByVal fileType As String)
         Using work As New WorkFolder()
-            ' The first claim has both dates; the second only the date of illness.
-            Dim segments = SecondClaimAs(work, fileType, "ILLNESS_DATE", "2024-01-20")
+            ' The first claim has both illness dates; the second only the date of illness and the
+            ' admission date.
+            Dim segments = SecondClaimAs(work, fileType, "ILLNESS_DATE", "2024-01-20", "PV_FROM_HOSP_DATE", "2024-01-30")
 
             Assert.Equal({"DTP*431*D8*20240102", "DTP*438*D8*20231120"}, segments.Where(Function(s) s.StartsWith("DTP*43")))
+            Assert.DoesNotContain(segments, Function(s) s.StartsWith("DTP*096"))
             ClaimFile.AssertWellFormed(segments)
         End Using
     End Sub
