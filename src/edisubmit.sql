@@ -1,5 +1,5 @@
 -- The edisubmit table that EDICL reads its claims from: every column that AssingDbValues
--- (Std837X098.6.vb) reads and readXmlFile (DataUtility.vb) writes. One row is one service line.
+-- (Std837X098.DbValues.vb) reads and readXmlFile (DataUtility.vb) writes. One row is one service line.
 -- Written for SQL Server; the same script makes the table of the SQLite file that stands in for
 -- the Access database.
 CREATE TABLE edisubmit (
