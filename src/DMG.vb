@@ -38,14 +38,14 @@ Class DMG
             Return ""
         End Get
         Set(ByVal value As String)
-            L2010BA_DMG03 = Mid(value)
+            L2010BA_DMG03 = FirstCharacter(value)
         End Set
     End Property
     ''' <summary>
     ''' Keeps only the first character, so "Female" becomes "F". An empty string passes through
     ''' unchanged. The value must not be Nothing, because Length is read.
     ''' </summary>
-    Private Function Mid(ByVal sex As String) As String
+    Private Function FirstCharacter(ByVal sex As String) As String
         If sex.Length > 1 Then
             sex = sex.Substring(0, 1)
         End If

@@ -9,12 +9,12 @@ Class  FactoryForXmlFileDataSource
 End Class
 
 Class Context
-    Private strategys As IStrategy
-    Public Sub New(ByVal strg As Object)
-        strategys = CType(strg, IStrategy)
+    Private strategy As IStrategy
+    Public Sub New(ByVal strategy As IStrategy)
+        Me.strategy = strategy
     End Sub
     Public Sub Execute()
-        strategys.Execute()
+        strategy.Execute()
     End Sub
 
 End Class
@@ -81,8 +81,8 @@ Class StrategyForXmlDataSource
             Dim xmlfilelist As Object = My.Settings.xmlFileList
             Dim indexArray As Integer = 0
             Dim currentFile As String
-            Dim dbtype8 As Object = My.Settings.dbType
-            Dim acdbpath8 As Object = My.Settings.AccessDbSourcePath
+            Dim savedDbType As Object = My.Settings.dbType
+            Dim savedAccessDbSourcePath As Object = My.Settings.AccessDbSourcePath
             My.Settings.dbType = "ACCESS"
             My.Settings.AccessDbSourcePath = EDIConfiguration.GetValue("AccessDbSourcePath")
             If connMng.FetchDbData() Then
@@ -98,15 +98,15 @@ Class StrategyForXmlDataSource
             'set the setting "xmlTableFlag" to true so that flag is used to specify that data is getting fetched from xml document
 
             Utility.Logging("StrategyForXmlDataSource - " & "Start ")
-            Dim emptyarray8 As New ArrayList
+            Dim noXmlFiles As New ArrayList
             My.Settings.xmlTableFlag = True
 
 
-            ediMainObj.EdiMainClassFunctionCall(My.Settings.EDIStandardFlag, "DataBase", My.Settings.dbType, My.Settings.AccessDbSourcePath, emptyarray8, "", "", "", "", My.Settings.gvFilePathRoot, My.Settings.ediFileType)
+            ediMainObj.EdiMainClassFunctionCall(My.Settings.EDIStandardFlag, "DataBase", My.Settings.dbType, My.Settings.AccessDbSourcePath, noXmlFiles, "", "", "", "", My.Settings.gvFilePathRoot, My.Settings.ediFileType)
             My.Settings.xmlTableFlag = False
             Utility.Logging("StrategyForXmlDataSource - " & "End ")
-            My.Settings.dbType = dbtype8
-            My.Settings.AccessDbSourcePath = acdbpath8
+            My.Settings.dbType = savedDbType
+            My.Settings.AccessDbSourcePath = savedAccessDbSourcePath
         Catch ex As Exception
             Utility.Logging("Exception: " & "StrategyForXmlDataSource -> " & "Execute:" & ex.Message)
         End Try

@@ -1,14 +1,14 @@
 Friend Class REF_EI_or_SY
-    Dim _REF2 As Object
-    Dim REF012 As Object
-    Dim REF022 As Object
+    Dim _REF As Object
+    Dim REF01 As Object
+    Dim REF02 As Object
     Dim BILLING_TAXID_TYPE As Object
     Dim M_Seperator = My.Settings.M_Seperator
     Dim M_LineSeperator = My.Settings.M_LineSeperator
     Property Transaction() As String
         Get
-            _REF2 = "REF" & M_Seperator & REF012 & M_Seperator & REF022 & M_LineSeperator
-            Return _REF2
+            _REF = "REF" & M_Seperator & REF01 & M_Seperator & REF02 & M_LineSeperator
+            Return _REF
         End Get
         Set(ByVal value As String)
 
@@ -19,13 +19,12 @@ Friend Class REF_EI_or_SY
             Return ""
         End Get
         Set(ByVal value As String)
-            REF012 = ""
             ' Only the trimmed text "EIN" yields "EI"; anything else, including empty, yields
             ' "SY".
             If Trim(value) = "EIN" Then
-                REF012 = "EI"
+                REF01 = "EI"
             Else
-                REF012 = "SY"
+                REF01 = "SY"
             End If
         End Set
     End Property
@@ -35,7 +34,7 @@ Friend Class REF_EI_or_SY
         End Get
         Set(ByVal value As String)
             ' Dashes are removed and the result trimmed, so "12-3456789" becomes "123456789".
-            REF022 = Trim(Replace(value, "-", ""))
+            REF02 = Trim(Replace(value, "-", ""))
         End Set
     End Property
 End Class

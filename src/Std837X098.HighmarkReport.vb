@@ -40,7 +40,7 @@ Partial Friend Class Std837X098
                 ' M_Col1 holds the previous row's value and is then forced to 1, so the ISA to
                 ' NM1_40 header block is written only for the first row of a run;
                 ' RefreshGlobalVariables has set it to 0 before that row.
-                Dim LineNumberCTR = My.Settings.M_Col1
+                Dim HeaderFlag = My.Settings.M_Col1
                 My.Settings.M_Col1 = 1
 
                 ' The system date is taken again for each row, so rows of one batch can carry
@@ -49,7 +49,7 @@ Partial Friend Class Std837X098
                 'Refresh variables used for latest batch claim
                 AssingDbValues(My.Settings.tblEDI.Rows(My.Settings.curRowIndex))
 
-                If LineNumberCTR <> 1 Then
+                If HeaderFlag <> 1 Then
                     strClaimSegment = strClaimSegment & GetSegment("ISA")
                     strClaimSegment = strClaimSegment & GetSegment("GS")
                     strClaimSegment = strClaimSegment & GetSegment("ST")
@@ -118,7 +118,6 @@ Partial Friend Class Std837X098
 
                     'New Hierarchical Struct
                     My.Settings.M_HLSubCtr = My.Settings.M_HLSubCtr + 1
-                    Dim HLSubCntr = My.Settings.M_HLSubCtr
                     ' Restarting the line number here makes each claim's service lines count from
                     ' 1.
                     My.Settings.M_CPT_No = 1
@@ -244,43 +243,43 @@ Partial Friend Class Std837X098
                     '    N3*Facility Address(1)
                     '    N4*Facility City * State * Zip
                     If (Len(Trim(facility_Number)) > 0) And Trim(facility_Number <> "") Then
-                        Dim AXN3, AXN4, ZFNM1 As Object
+                        Dim FacilityN3, FacilityN4, FacilityNM1 As Object
                         If Len(Trim(facility_Number)) > 0 Then
                             ' The facility name is compared with at most the first 35 characters
                             ' of BILLING_NAME to choose between the two NM1 FA forms.
                             If Trim(facility_Name) = (Trim(Left(BILLING_NAME, 35))) Then
-                                ZFNM1 = GetSegment("NM1_FA_WithoutFacilityName")
+                                FacilityNM1 = GetSegment("NM1_FA_WithoutFacilityName")
                             Else
-                                ZFNM1 = GetSegment("NM1_FA_WithFacilityName")
+                                FacilityNM1 = GetSegment("NM1_FA_WithFacilityName")
                             End If
                             My.Settings.M_LineCount = My.Settings.M_LineCount + 1
                         ElseIf Not (facility_Name = Nothing) And facility_Name <> "" Then
                             If Trim(facility_Name) = (Trim(Left(BILLING_NAME, 35))) Then
-                                ZFNM1 = GetSegment("NM1_FA_WithoutFacilityName")
+                                FacilityNM1 = GetSegment("NM1_FA_WithoutFacilityName")
                             Else
-                                ZFNM1 = GetSegment("NM1_FA_WithFacilityName")
+                                FacilityNM1 = GetSegment("NM1_FA_WithFacilityName")
                             End If
                             My.Settings.M_LineCount = My.Settings.M_LineCount + 1
                         Else
-                            ZFNM1 = "NM1" & M_Seperator & "FA" & M_Seperator & "2" & M_LineSeperator
+                            FacilityNM1 = "NM1" & M_Seperator & "FA" & M_Seperator & "2" & M_LineSeperator
                             My.Settings.M_LineCount = My.Settings.M_LineCount + 1
                         End If
 
-                        strClaimSegment = strClaimSegment & ZFNM1
-                        AXN3 = GetSegment("N3_Facility")
+                        strClaimSegment = strClaimSegment & FacilityNM1
+                        FacilityN3 = GetSegment("N3_Facility")
                         ' The counter rises only when text was returned, which keeps it equal to
                         ' the segments actually appended.
-                        If Trim(AXN3) <> "" Then
+                        If Trim(FacilityN3) <> "" Then
                             My.Settings.M_LineCount = My.Settings.M_LineCount + 1
                         End If
-                        strClaimSegment = strClaimSegment & AXN3 'N3 part
-                        AXN4 = GetSegment("N4_Facility")
-                        If Trim(AXN4) <> "" Then
+                        strClaimSegment = strClaimSegment & FacilityN3 'N3 part
+                        FacilityN4 = GetSegment("N4_Facility")
+                        If Trim(FacilityN4) <> "" Then
                             My.Settings.M_LineCount = My.Settings.M_LineCount + 1
                         End If
-                        strClaimSegment = strClaimSegment & AXN4 'N4 part
+                        strClaimSegment = strClaimSegment & FacilityN4 'N4 part
 
-                        Dim AXREF = GetSegment("REF_Facility")
+                        Dim FacilityREF = GetSegment("REF_Facility")
 
                     End If
                 End If
