@@ -39,14 +39,11 @@ Friend Class DataUtility
         Dim sReader As XmlTextReader = Nothing
         Try
             Dim DrRow As DataRow
-            Dim xPath As String
-            xPath = filePath
-            sReader = New XmlTextReader(xPath)
+            sReader = New XmlTextReader(filePath)
             ' With no resolver, the reader does not fetch external DTDs or entities referenced in
             ' the file.
             sReader.XmlResolver = Nothing
-            Dim xAttributes As String
-            Dim xTable As String, xContent As String
+            Dim xFIRST_NAME As String, xContent As String
             ' Whitespace nodes are not reported, so each Read lands on a markup node and each
             ' ReadElementString moves straight to the next sibling element. The fixed Read counts
             ' in this method depend on this.
@@ -74,19 +71,18 @@ Friend Class DataUtility
                     ' throws ArgumentException. Rows from earlier calls are not cleared, so
                     ' reading several files accumulates into the same table.
                     DrRow = My.Settings.tblEDI.NewRow()
-                    xAttributes = sReader.GetAttribute("ID")
                     ' Steps from the record element onto its first child, so every record must
                     ' begin with FIRST_NAME.
                     sReader.Read()
                     ' ReadElementString checks the element name and then moves past the end tag.
                     ' The children must therefore appear in exactly this order with exactly these
                     ' names. A missing, extra or reordered element throws XmlException.
-                    xTable = sReader.ReadElementString("FIRST_NAME")
+                    xFIRST_NAME = sReader.ReadElementString("FIRST_NAME")
 
                     ' Whitespace-only content becomes DBNull. Other values are stored as read,
                     ' including any leading and trailing spaces. The same rule applies to every
                     ' field below.
-                    If Trim(xTable) = "" Then DrRow("FIRST_NAME") = DBNull.Value Else DrRow("FIRST_NAME") = xTable
+                    If Trim(xFIRST_NAME) = "" Then DrRow("FIRST_NAME") = DBNull.Value Else DrRow("FIRST_NAME") = xFIRST_NAME
 
                     xContent = sReader.ReadElementString("MIDDLE_NAME")
 
@@ -988,15 +984,11 @@ Friend Class DataUtility
         ' Hour ranges from 0 to 23, so one leading zero is enough, and hour 0 gives "00".
         If m_Hour <= 9 Then
             m_Hour = "0" & m_Hour
-        Else
-            m_Hour = m_Hour
         End If
 
         m_Minute = DateAndTime.Minute(m_Time)
         If m_Minute <= 9 Then
             m_Minute = "0" & m_Minute
-        Else
-            m_Minute = m_Minute
         End If
 
         Return Trim(m_Hour) & Trim(m_Minute)
@@ -1008,21 +1000,16 @@ Friend Class DataUtility
     Public Function GetHourMinute(ByVal tTime As Date) As String
 
         Dim m_Hour, m_Minute, m_Time
-        m_Time = DateTime.Now
         m_Time = tTime
 
         m_Hour = DateAndTime.Hour(m_Time)
         If m_Hour <= 9 Then
             m_Hour = "0" & m_Hour
-        Else
-            m_Hour = m_Hour
         End If
 
         m_Minute = DateAndTime.Minute(m_Time)
         If m_Minute <= 9 Then
             m_Minute = "0" & m_Minute
-        Else
-            m_Minute = m_Minute
         End If
 
         Return Trim(m_Hour) & Trim(m_Minute)
@@ -1128,15 +1115,12 @@ Friend Class DataUtility
     Public Function Validate_PriorAuthNum(ByVal strAuthnum As String) As Integer
         Dim state, tmp, retval
         Dim i As Integer
-        Dim tmpresult
-
-        tmpresult = strAuthnum
 
         state = 0
         ' Len of Nothing is 0, so a null number fails this check instead of throwing.
-        If Len(tmpresult) = 10 Then
-            For i = 1 To Len(tmpresult) Step 1
-                tmp = Mid(tmpresult, i, 1)
+        If Len(strAuthnum) = 10 Then
+            For i = 1 To Len(strAuthnum) Step 1
+                tmp = Mid(strAuthnum, i, 1)
                 If i = 3 Then
                     ' 65 to 90 are the ASCII codes of A to Z, so lowercase letters and digits fail
                     ' at position 3.

@@ -2,8 +2,8 @@ Class EditConfiguration
     Public docName As String = Nothing
     Private node As Xml.XmlNode = Nothing
 
-    Public Sub New(ByVal doc As Object)
-        docName = CType(doc, String)
+    Public Sub New(ByVal doc As String)
+        docName = doc
     End Sub
 
     Public Function SetValue(ByVal key As Object, ByVal value As Object) As Boolean

@@ -34,45 +34,33 @@ Class HI
                     PAT_L2300_HI = PAT_L2300_HI & M_LineSeperator
                 End If
             Else
-                ' l1 always starts with "BK:", so the principal code is written even when Diag1 is
-                ' blank. Later codes use "BF:".
-                Dim l1 As Object = "", l11, l12 As Object
-                Dim l2 As Object = "", l21, l22 As Object
-                Dim l3 As Object = "", l31, l32 As Object
-                Dim l4 As Object = ""
-                l11 = "BK:"
-                l12 = Utility.FunDiagTran(pv_diag1)
-                l1 = l11 & l12
+                ' code1 always starts with "BK:", so the principal code is written even when Diag1
+                ' is blank. Later codes use "BF:".
+                Dim code1 As Object = "BK:" & Utility.FunDiagTran(pv_diag1)
+                Dim code2 As Object = "", code3 As Object = "", code4 As Object = ""
 
                 If Len(Trim(pv_diag2)) > 0 Then
-                    l21 = "BF:"
-                    l22 = Utility.FunDiagTran(pv_diag2)
-                    l2 = l21 & l22
+                    code2 = "BF:" & Utility.FunDiagTran(pv_diag2)
                 End If
 
                 If Len(Trim(pv_diag3)) > 0 Then
-                    l31 = "BF:"
-                    l32 = Utility.FunDiagTran(pv_diag3)
-                    l3 = l31 & l32
+                    code3 = "BF:" & Utility.FunDiagTran(pv_diag3)
                 End If
 
                 If Len(Trim(pv_diag4)) > 0 Then
-                    Dim l41, l42 As Object
-                    l41 = "BF:"
-                    l42 = Utility.FunDiagTran(pv_diag4)
-                    l4 = l41 & l42
+                    code4 = "BF:" & Utility.FunDiagTran(pv_diag4)
                 End If
 
                 ' As on the Medicare path, the codes are written up to the first blank one, so
                 ' Diag2 blank and Diag3 set gives Diag1 alone.
-                If l1 <> "" And l2 <> "" And l3 <> "" And l4 <> "" Then
-                    PAT_L2300_HI = "HI" & M_Seperator & l1 & M_Seperator & l2 & M_Seperator & l3 & M_Seperator & l4 & M_LineSeperator
-                ElseIf l1 <> "" And l2 <> "" And l3 <> "" And l4 = "" Then
-                    PAT_L2300_HI = "HI" & M_Seperator & l1 & M_Seperator & l2 & M_Seperator & l3 & M_LineSeperator
-                ElseIf l1 <> "" And l2 <> "" And l3 = "" Then
-                    PAT_L2300_HI = "HI" & M_Seperator & l1 & M_Seperator & l2 & M_LineSeperator
-                ElseIf l1 <> "" And l2 = "" Then
-                    PAT_L2300_HI = "HI" & M_Seperator & l1 & M_LineSeperator
+                If code1 <> "" And code2 <> "" And code3 <> "" And code4 <> "" Then
+                    PAT_L2300_HI = "HI" & M_Seperator & code1 & M_Seperator & code2 & M_Seperator & code3 & M_Seperator & code4 & M_LineSeperator
+                ElseIf code1 <> "" And code2 <> "" And code3 <> "" And code4 = "" Then
+                    PAT_L2300_HI = "HI" & M_Seperator & code1 & M_Seperator & code2 & M_Seperator & code3 & M_LineSeperator
+                ElseIf code1 <> "" And code2 <> "" And code3 = "" Then
+                    PAT_L2300_HI = "HI" & M_Seperator & code1 & M_Seperator & code2 & M_LineSeperator
+                ElseIf code1 <> "" And code2 = "" Then
+                    PAT_L2300_HI = "HI" & M_Seperator & code1 & M_LineSeperator
                 End If
             End If
 
