@@ -33,9 +33,9 @@ Partial Friend Class Std837X098
                 RefreshDbVariables()
                 RefreshAppVariables()
 
-                M_PatienID = My.Settings.M_PatientId
+                M_PatientID = My.Settings.M_PatientId
                 M_CPT_No = My.Settings.M_CPT_No
-                M_Var4 = My.Settings.M_LineCount
+                M_LineCount = My.Settings.M_LineCount
 
                 ' M_Col1 holds the previous row's value and is then forced to 1, so the ISA to
                 ' NM1_40 header block is written only for the first row of a run;
@@ -80,7 +80,7 @@ Partial Friend Class Std837X098
                     M_ProvNum = ren_doc_pnum
                     My.Settings.M_ProvNum = M_ProvNum
                     ' A new provider always opens its own subscriber and claim block below.
-                    M_PatienID = String.Empty
+                    M_PatientID = String.Empty
                     My.Settings.M_HLSubCtr = My.Settings.M_HLSubCtr + 1
                     My.Settings.M_HLCtr = My.Settings.M_HLSubCtr
                     strClaimSegment = strClaimSegment & GetSegment("HL") '' Policy Holder
@@ -110,11 +110,11 @@ Partial Friend Class Std837X098
 
 
                 ' A new provider, patient or facility opens a new claim; the billing block above has
-                ' emptied M_PatienID for a new provider.
-                If M_PatienID <> patient_id Or My.Settings.M_LastSrvFacility <> facility_Name Then
+                ' emptied M_PatientID for a new provider.
+                If M_PatientID <> patient_id Or My.Settings.M_LastSrvFacility <> facility_Name Then
                     My.Settings.M_LastSrvFacility = facility_Name
-                    M_PatienID = patient_id
-                    My.Settings.M_PatientId = M_PatienID
+                    M_PatientID = patient_id
+                    My.Settings.M_PatientId = M_PatientID
 
                     'New Hierarchical Struct
                     My.Settings.M_HLSubCtr = My.Settings.M_HLSubCtr + 1

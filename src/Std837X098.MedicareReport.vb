@@ -38,12 +38,12 @@ Partial Class Std837X098
                 RefreshAppVariables()
 
                 M_CPT_No = My.Settings.M_CPT_No
-                M_PatienID = My.Settings.M_PatientId
+                M_PatientID = My.Settings.M_PatientId
                 M_ProvNum = My.Settings.M_ProvNum
                 M_ProvHL_No = My.Settings.M_ProvHL_No
                 M_HLFlag = My.Settings.M_HLFlag
-                M_Var4 = My.Settings.M_LineCount
-                M_Flag = My.Settings.M_Col1
+                M_LineCount = My.Settings.M_LineCount
+                M_HeaderFlag = My.Settings.M_Col1
                 M_HL_Ctr = My.Settings.M_HLCtr
 
                 ' Must run before the header, provider and patient checks below, which read the
@@ -52,7 +52,7 @@ Partial Class Std837X098
 
                 '-----------------------------------------------------
                 'This generates the header info
-                If M_Flag <> 1 Then
+                If M_HeaderFlag <> 1 Then
                     My.Settings.M_Col1 = 1
                     m_SysDate = DateTime.Now()
 
@@ -98,7 +98,7 @@ Partial Class Std837X098
                     M_ProvNum = ren_doc_pnum
                     My.Settings.M_ProvNum = M_ProvNum
                     ' A new provider always opens its own subscriber and claim block below.
-                    M_PatienID = String.Empty
+                    M_PatientID = String.Empty
 
                     My.Settings.M_HLCtr = My.Settings.M_HLCtr + 1
                     My.Settings.M_HLFlag = 0
@@ -174,10 +174,10 @@ Partial Class Std837X098
 
                 ' A new subscriber and claim block starts when the provider, the patient or the
                 ' service facility changes. The same patient at two facilities gives two claims.
-                If M_PatienID <> patient_id Or My.Settings.M_LastSrvFacility <> facility_Name Then
+                If M_PatientID <> patient_id Or My.Settings.M_LastSrvFacility <> facility_Name Then
                     My.Settings.M_LastSrvFacility = facility_Name
-                    M_PatienID = patient_id
-                    My.Settings.M_PatientId = M_PatienID
+                    M_PatientID = patient_id
+                    My.Settings.M_PatientId = M_PatientID
                     ' LX numbering restarts at 1 for each claim.
                     My.Settings.M_CPT_No = 1
 
@@ -259,12 +259,12 @@ Partial Class Std837X098
                     If pv_from_hosp_date = Nothing Or pv_to_hosp_date = Nothing Then
                         idtp2300sgn2cnt = 0
                     Else
-                        ' M_Var3 is set before each of the two hospital DTP calls, admission first
-                        ' and then discharge.
-                        M_Var3 = pv_from_hosp_date
+                        ' M_HospitalDate is set before each of the two hospital DTP calls, admission
+                        ' first and then discharge.
+                        M_HospitalDate = pv_from_hosp_date
                         DTPTag = "435"
                         M_AdmissionDt_DTP435 = GetSegment("DTP")
-                        M_Var3 = pv_to_hosp_date
+                        M_HospitalDate = pv_to_hosp_date
                         DTPTag = "096"
                         M_DischargeDt_DTP096 = GetSegment("DTP")
                         My.Settings.M_LineCount = My.Settings.M_LineCount + 2
@@ -317,11 +317,11 @@ Partial Class Std837X098
                     End If
                     '-------------------------------CHANGE END ---------------------------------
 
-                    M_PatVisit = GetSegment("HI")
+                    M_Diagnosis_HI = GetSegment("HI")
 
                     My.Settings.M_LineCount = My.Settings.M_LineCount + 1
 
-                    M_Ref_Doc1 = GetSegment("NM1_DN")
+                    M_RefDocName_NMDN = GetSegment("NM1_DN")
 
                     My.Settings.M_LineCount = My.Settings.M_LineCount + 1
 
@@ -332,7 +332,7 @@ Partial Class Std837X098
                     ' when PRACTICE_TYPEID is non-zero.
                     If PRACTICE_TYPEID <> 0 Then
 
-                        M_Ref_Doc2 = GetSegment("NM1_82")
+                        M_RenDocName_NM82 = GetSegment("NM1_82")
                         My.Settings.M_LineCount = My.Settings.M_LineCount + 1
 
                         M_RenSplty_PRVPE = GetSegment("PRV_PE")
@@ -391,10 +391,10 @@ Partial Class Std837X098
                         Trim(M_Similar_Illness_Date) & Trim(M_From_Disability_Date) & _
                         Trim(M_To_Disability_Date) & Trim(M_AdmissionDt_DTP435) & _
                         Trim(M_DischargeDt_DTP096) & Trim(M_AmtRecd) & Trim(M_LabCharges) & _
-                        Trim(M_PriorAuthNum) & Trim(M_CLIA_2300) & Trim(M_PatVisit)
+                        Trim(M_PriorAuthNum) & Trim(M_CLIA_2300) & Trim(M_Diagnosis_HI)
 
                     '=========Checking for Repetition
-                    SEGMENT8 = Trim(M_Ref_Doc1) & Trim(M_Ref_Doc2) & Trim(M_RenSplty_PRVPE) & _
+                    SEGMENT8 = Trim(M_RefDocName_NMDN) & Trim(M_RenDocName_NM82) & Trim(M_RenSplty_PRVPE) & _
                         M_RenProv_SecIdentity & M_RenProv_SecIdentity2 & Trim(M_SrvFac_Location) & _
                         Trim(M_SrvFac_Address) & Trim(M_SrvFacCSZ_N4) & Trim(M_SrvFac_SecIdentity)
                 End If
@@ -402,13 +402,13 @@ Partial Class Std837X098
                 M_ServiceDt_Frm = Utility.GetDate(from_Date)
                 M_ServiceDt_To = Utility.GetDate(to_Date)
                 '-------------------------------
-                M_Ref1 = GetSegment("DTP_472")
+                M_ServiceDt_DTP472 = GetSegment("DTP_472")
                 My.Settings.M_LineCount = My.Settings.M_LineCount + 1
 
                 ' The LX number comes from M_CPT_No, which is then advanced. For example, a claim
                 ' over three rows gives LX 1, 2 and 3, and the next claim starts again at 1.
                 M_CPT_No = My.Settings.M_CPT_No
-                M_Loop3 = GetSegment("LX")
+                M_ServiceLine_LX = GetSegment("LX")
 
 
                 My.Settings.M_CPT_No = M_CPT_No + 1
@@ -477,9 +477,9 @@ Partial Class Std837X098
                 End If
 
                 If (Trim(bill_notes <> "") And bill_notes <> Nothing) And Not (Trim(bill_notes) = "None") Then
-                    M_LXSegment = Trim(M_Loop3) & Trim(M_Service) & Trim(M_Ref1) & Trim(M_LineNote)
+                    M_LXSegment = Trim(M_ServiceLine_LX) & Trim(M_Service) & Trim(M_ServiceDt_DTP472) & Trim(M_LineNote)
                 Else
-                    M_LXSegment = Trim(M_Loop3) & Trim(M_Service) & Trim(M_Ref1)
+                    M_LXSegment = Trim(M_ServiceLine_LX) & Trim(M_Service) & Trim(M_ServiceDt_DTP472)
                 End If
 
                 If Trim(My.Settings.M_Rows) <> Trim(mrowcount) Then

@@ -41,25 +41,25 @@ Partial Friend Class Std837X098
 		M_AdmissionDt_DTP435 = Nothing
 		M_DischargeDt_DTP440 = Nothing
 		M_ROIDt_DTP440 = Nothing
-		M_Ref_Doc1 = Nothing
-		M_Ref_Doc2 = Nothing
+		M_RefDocName_NMDN = Nothing
+		M_RenDocName_NM82 = Nothing
 		M_SPLocADD_N3 = Nothing
 		M_SPLocCSZ_N4 = Nothing
 		M_LineNote = Nothing
 		'for pos_code we below pos_id variable
 		M_Relation1 = Nothing
-		M_Var3 = Nothing
+		M_HospitalDate = Nothing
 		M_Relation2 = Nothing
 		M_From_Disability_Date = Nothing
 		M_To_Disability_Date = Nothing
-		M_Ref1 = Nothing
+		M_ServiceDt_DTP472 = Nothing
 		M_Ref_Var = Nothing
 		M_Ref3 = Nothing
-		M_Loop3 = Nothing
+		M_ServiceLine_LX = Nothing
 		M_ICD = Nothing
 		' ICD diagnoses codes
 		M_Service = Nothing
-		M_PatVisit = Nothing
+		M_Diagnosis_HI = Nothing
 		M_AmtRecd = Nothing
 		M_LabCharges = Nothing
 		M_LAD_DTP573 = Nothing
@@ -83,15 +83,14 @@ Partial Friend Class Std837X098
 		M_Billing_Identity = Nothing
 		M_Payr_Identity = Nothing
 		M_RefProv_SecIdentity = Nothing
-		M_Flag = Nothing
+		M_HeaderFlag = Nothing
 		M_Rows = Nothing
 		M_CPT_No = Nothing
-		M_PatientID = Nothing
-		M_Var4 = Nothing
+		M_LineCount = Nothing
 		' m_SysDate is cleared with this group, not with the database values, so any date held in
 		' it has to be set again after each call.
 		m_SysDate = Nothing
-		M_PatienID = Nothing
+		M_PatientID = Nothing
 		M_SubsDOB = Nothing
 		M_ProvNum = Nothing
 		M_HLFlag = Nothing

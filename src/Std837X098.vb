@@ -22,7 +22,6 @@ Partial Friend Class Std837X098
     Dim strAllBatchCliams As Object
     Dim m_SysDate As Object
     Dim M_CPT_No As Object
-    Dim M_PatientID As Object
     Dim M_Seperator As Object
     Dim M_LineSeperator As Object
     Dim M_SourceID As Object
@@ -277,24 +276,24 @@ Partial Friend Class Std837X098
     Dim M_DischargeDt_DTP440 As Object
     Dim M_ROIDt_DTP440 As Object
 
-    Dim M_Ref_Doc1 As Object
-    Dim M_Ref_Doc2 As Object
+    Dim M_RefDocName_NMDN As Object
+    Dim M_RenDocName_NM82 As Object
 
     Dim M_SPLocADD_N3 As Object
     Dim M_SPLocCSZ_N4 As Object
 
     Dim M_LineNote As Object
     Dim M_Relation1 As Object
-    Dim M_Var3 As Object
+    Dim M_HospitalDate As Object
     Dim M_Relation2 As Object
-    Dim M_Ref1 As Object
+    Dim M_ServiceDt_DTP472 As Object
     Dim M_Ref_Var As Object
     Dim M_Ref3 As Object
 
-    Dim M_Loop3 As Object
+    Dim M_ServiceLine_LX As Object
     Dim M_ICD As Object
     Dim M_Service As Object
-    Dim M_PatVisit As Object
+    Dim M_Diagnosis_HI As Object
 
 
     Dim M_AmtRecd As Object
@@ -332,11 +331,11 @@ Partial Friend Class Std837X098
     Dim M_Billing_Identity As Object
     Dim M_Payr_Identity As Object
     Dim M_RefProv_SecIdentity As Object
-    Dim M_Flag As Object
+    Dim M_HeaderFlag As Object
     Dim M_Rows As Object
 
-    Dim M_Var4 As Object
-    Dim M_PatienID As Object
+    Dim M_LineCount As Object
+    Dim M_PatientID As Object
     Dim M_SubsDOB As Object
     Dim M_ProvNum As Object
     Dim M_HLFlag As Object
