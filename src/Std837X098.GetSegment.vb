@@ -12,7 +12,6 @@ Partial Class Std837X098
         ' Names are matched exactly with a case-sensitive string compare, so a caller's string
         ' must equal the case label character for character.
         Select Case className
-            'Section 1  ISA  ---> RequiredSegment.ISA 
             Case "ISA"
                 Dim isaSeg As New ISA        ' ---- ISA segment
                 ' The two branches differ in the ID source, the padding and the ID qualifier; both
@@ -60,7 +59,6 @@ Partial Class Std837X098
                 ' segment text is taken.
                 GetSegment = isaSeg.Transaction
 
-                'Section 2  GS 
             Case "GS"
                 Dim gsSeg As New GS        '----   GS segment
                 gsSeg.GSSourceID = SOURCE_ID          '       Application Sender's Code

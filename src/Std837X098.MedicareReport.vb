@@ -308,14 +308,12 @@ Partial Class Std837X098
                         M_PriorAuthNum = ""
                     End If
 
-                    '-------------------------------CHANGE START ---------------------------------
                     If Prior_Auth_Number <> Nothing And Prior_Auth_Number <> "" And iPriorAthCd = 1 Then
                         M_CLIA_2300 = GetSegment("REF_X4")
                         My.Settings.M_LineCount = My.Settings.M_LineCount + 1
                     Else
                         M_CLIA_2300 = ""
                     End If
-                    '-------------------------------CHANGE END ---------------------------------
 
                     M_Diagnosis_HI = GetSegment("HI")
 
@@ -336,7 +334,6 @@ Partial Class Std837X098
                         My.Settings.M_LineCount = My.Settings.M_LineCount + 1
 
                         M_RenSplty_PRVPE = GetSegment("PRV_PE")
-                        'Add New Segment(PRV_PE)
 
                         My.Settings.M_LineCount = My.Settings.M_LineCount + 1
 
